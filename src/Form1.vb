@@ -306,6 +306,20 @@ Public Class Form1
         End If
 
     End Sub
+    ''' <summary>
+    ''' Sets the shared startTime from the start controls, the inverse of getTimesFromFile: 12 AM is
+    ''' hour 0, 12 PM is hour 12, and the other PM hours add 12.
+    ''' </summary>
+    Public Sub getStartTime()
+        Dim hour As Integer = CInt(Me.cmbHour1.Text) Mod 12
+        If Me.cmbPeriod1.Text = "PM" Then hour = hour + 12
+        Form1.startTime = Me.DateTimePicker1.Value.Date.AddHours(hour).AddMinutes(CInt(Me.cmbMinute1.Text))
+    End Sub
+    Public Sub getEndTime()
+        Dim hour As Integer = CInt(Me.cmbHour2.Text) Mod 12
+        If Me.cmbPeriod2.Text = "PM" Then hour = hour + 12
+        Form1.endTime = Me.DateTimePicker2.Value.Date.AddHours(hour).AddMinutes(CInt(Me.cmbMinute2.Text))
+    End Sub
     Public Sub deleteSelected()
         If (Me.ListBox_Files.Items.Count > 0) Then
             ' Nothing is removed when no item is selected. The panels are turned off once the list
