@@ -285,6 +285,7 @@ Public Class Form1
             Helper_TMC.getExcelFileReady(int)
             Me.updateProgress("Assigning Vehicles to Corresponding Banks", 50)
             Helper_TMC.populateBanks()
+            Helper_TMC.findPeakHour(int)
             Me.updateProgress("Doing Some Final Cleanup", 95)
             Helper_TMC.setApproachNames(int)
             Dim ss As Date = Me.DateTimePicker1.Value

@@ -327,6 +327,28 @@ Module Helper_TMC
 
     End Sub
 
+    ''' <summary>
+    ''' Writes one peak interval into the Summary sheet in the Combined layout.
+    ''' </summary>
+    Public Sub insertIntoSummaryPeakHour(ByVal K As Integer, ByVal row As Integer)
+        insertIntoCombined(K, row)
+    End Sub
+
+    ''' <summary>
+    ''' The row under the peak rows 15 to 14 + ints gets the peak hour's period in column A and the
+    ''' sum of each count column B to Y over those rows.
+    ''' </summary>
+    Public Sub insertPeakHourFormulas(ByVal kstar As Integer, ByVal int As Integer, ByVal ints As Integer)
+        Dim row As Integer = 15 + ints
+        Dim peak As New SimpleRow
+        peak.startAtDate = Form1.intervals(kstar).startAtDate
+        peak.endAtDate = Form1.intervals(kstar + ints - 1).endAtDate
+        InsertText(wsp, peak.getTimePeriod, "A", row)
+        For col As Integer = Asc("B") To Asc("Y")
+            InsertFormula(wsp, "SUM(" & Chr(col) & "15:" & Chr(col) & (row - 1) & ")", Chr(col), row)
+        Next
+    End Sub
+
     Public Sub insertIntoBank1(ByVal K As Integer, ByVal row As Integer)
 
         InsertText(wsp, Form1.intervals(K).getTimePeriod, "A", row)
