@@ -147,10 +147,10 @@ Module Helper_TMC
             Dim ints As Integer = CInt(60 / int)
 
 
-            ' Window starts run from 0 to Count - 1 - ints. With 12 fifteen-minute intervals that
-            ' is starts 0 to 7, each summing four consecutive totals. For example, start 2 sums
+            ' Window starts run from 0 to Count - ints. With 12 fifteen-minute intervals that
+            ' is starts 0 to 8, each summing four consecutive totals. For example, start 2 sums
             ' intervals 2, 3, 4 and 5.
-            For K1 As Integer = 0 To Form1.intervals.Count - 1 - ints
+            For K1 As Integer = 0 To Form1.intervals.Count - ints
 
                 Dim sum As Integer = 0
                 For K2 As Integer = K1 To K1 + ints - 1
