@@ -196,9 +196,11 @@ Public Class Form1
         MsgBox(msg, MsgBoxStyle.Exclamation, title)
     End Sub
     Public Sub showMsgBoxP(ByVal msg As String)
+        Me.Enabled = True
         MsgBox("Start time needs to be before the end time. Change report range values and try again.", MsgBoxStyle.Exclamation, "Problem With Times Selected")
     End Sub
     Public Sub reportCompleted(ByVal s As String)
+        Me.Enabled = True
         Me.SL1.Text = "Report Created! Saved to: " & s
         Me.PB1.Visible = False
     End Sub
@@ -253,9 +255,11 @@ Public Class Form1
     End Sub
     Public Sub execute_TMC(ByVal interval As Integer)
         If (Me.SaveFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK) Then
-            ' The report runs on its own thread so the form stays responsive. Start passes the
-            ' interval through as the minutes argument.
+            ' The report runs on its own thread so the form keeps showing its progress. The form
+            ' takes no input until reportCompleted or showMsgBoxP ends the run, as the report reads
+            ' the file list and the range. Start passes the interval through as the minutes argument.
             Me._worker = New System.Threading.Thread(AddressOf genReportTMC)
+            Me.Enabled = False
             _worker.Start(interval)
         End If
     End Sub
@@ -350,6 +354,8 @@ Public Class Form1
     End Sub
     Private Sub ListBox_Files_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListBox_Files.DragDrop
         Me.ListBox_Files.BackColor = Color.White
+        ' Mono hands a drop to a disabled form too, so none is taken while a report runs.
+        If Not Me.Enabled Then Exit Sub
         Dim aryFiles() As String = CType(e.Data.GetData(System.Windows.Forms.DataFormats.FileDrop, False), String())
         For i As Integer = 0 To aryFiles.Length - 1
             Dim f As New IO.FileInfo(aryFiles(i))

@@ -40,14 +40,14 @@ Public Class ReportGeneratorTests
         GetType(Form1).GetMethod("ListBox_Files_DragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f.ListBox_Files, e})
     End Sub
 
-    ''' <summary>Runs action, closes the message box it shows and returns that box's title.</summary>
-    Private Shared Function messageTitle(ByVal owner As Form, ByVal action As Action) As String
+    ''' <summary>Runs action, closes (or accepts) the message box or dialog it shows and returns that box's title.</summary>
+    Private Shared Function messageTitle(ByVal owner As Form, ByVal action As Action, Optional ByVal accept As Boolean = False) As String
         Dim title As String = Nothing
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()
                                For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(o) o IsNot owner).ToList()
                                    title = box.Text
-                                   box.Close()
+                                   If accept Then box.AcceptButton.PerformClick() Else box.Close()
                                Next
                            End Sub
         t.Start()
@@ -127,7 +127,18 @@ Public Class ReportGeneratorTests
     Public Sub ReportHoldsStudyCountsBanksAndThePeakHour()
         Dim f As Form1 = openForm()
         drop(f, tdl("study.tdl", study))
-        Dim path As String = report(f, IO.Path.Combine(dir, "report.xlsx"))
+        Dim path As String = IO.Path.Combine(dir, "report.xlsx")
+        f.SaveFileDialog1.FileName = path
+        Assert.Equal("Save Report As...", messageTitle(f, AddressOf f.btnGenerateReport.PerformClick, True))
+        ' While the report runs, a second report, Clear and a drop are refused.
+        Dim again As String = messageTitle(f, AddressOf f.btnGenerateReport.PerformClick)
+        f.Button3.PerformClick()
+        drop(f, tdl("late.tdl", study))
+        Do Until f._worker.Join(10)
+            Application.DoEvents()
+        Loop
+        Assert.Null(again)
+        Assert.Equal(1, f.ListBox_Files.Items.Count)
         Assert.Equal("Report Created! Saved to: " & path, f.SL1.Text)
         f.Close()
 
