@@ -64,14 +64,14 @@ Public Class Form1
     ''' <summary>
     ''' Fills the start and end controls from one file. Lines before "#DATASTARTS" are skipped. The
     ''' first field of the first data row is the start; the end is the latest first field of any
-    ''' later row.
+    ''' later row. A row whose first field is not a date, such as a blank line, is skipped.
     ''' </summary>
     Public Sub getTimesFromFile(ByVal fname As String)
         Dim counter As Integer = 1
         ' These locals hide the shared startTime and endTime, so this method changes only the
-        ' controls.
-        Dim startTime As DateTime = New DateTime()
-        Dim endTime As Date = New DateTime()
+        ' controls. They start from the pickers, so a file with no data row keeps their dates.
+        Dim startTime As DateTime = Me.DateTimePicker1.Value
+        Dim endTime As Date = Me.DateTimePicker2.Value
         Dim sr As New IO.StreamReader(fname)
         Dim s1 As String = sr.ReadLine()
         Dim td As DateTime, str1 As String, i As Integer, end_hour As Integer
@@ -90,13 +90,13 @@ Public Class Form1
                         endTime_Array = str2.Split(CType(",", String))
                         index = 0
                         str1 = endTime_Array(index)
-                        startTime = Date.Parse(str1)
+                        If Not Date.TryParse(str1, startTime) Then Continue Do
                         endTime = startTime
                     Else
                         sum = (sr.ReadLine()).Split(CType(",", String))
                         index = 0
                         end_str = sum(index)
-                        end_date = Date.Parse(end_str)
+                        If Not Date.TryParse(end_str, end_date) Then Continue Do
                         If end_date.CompareTo(endTime) > 0 Then
                             endTime = end_date
                         End If
@@ -388,7 +388,7 @@ Public Class Form1
         Dim ft As IO.StreamReader = New IO.StreamReader(f)
         Dim isLegit As Boolean
         isLegit = False
-        If ft.ReadLine().Contains(FIELDTMC1) Then
+        If ft.ReadLine()?.Contains(FIELDTMC1) Then
             isLegit = True
         End If
         ft.Close() 'Close this file opened to check for the header

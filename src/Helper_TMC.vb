@@ -104,7 +104,8 @@ Module Helper_TMC
 
     Public Sub processLineTMC(ByVal linestr As String)
 
-        ' A line with fewer than four comma-separated fields throws when indexing split.
+        ' A line whose first field is not a date, such as a blank line, is skipped. Any other line
+        ' with fewer than four comma-separated fields throws when indexing split.
         Dim split As Array = linestr.Split(",")
         Dim c1 As Integer = 0
         Dim c2 As Integer = 1
@@ -112,11 +113,12 @@ Module Helper_TMC
         Dim c4 As Integer = 3
 
         Dim dstring As String = split(c1)
+        If Not DateTime.TryParse(dstring, Nothing) Then Exit Sub
         ' Fields 2 to 4 are joined without a separator. For example, "N", "T", "1" becomes "NT1".
         ' This must match the literals in assignToRow exactly, case included.
         Dim dccstring As String = split(c2) & split(c3) & split(c4)
         ' DateTime.Parse uses the current culture, so the timestamp format in the file must suit
-        ' the machine's settings. An unparsable value throws.
+        ' the machine's settings.
         Dim d As DateTime = DateTime.Parse(dstring)
 
 
