@@ -263,7 +263,7 @@ Public Class Form1
             _worker.Start(interval)
         End If
     End Sub
-    Public Sub genReportTMC(ByVal int As Integer)
+    Public Sub genReportTMC(ByVal interval As Integer)
         ' Lets this thread read SaveFileDialog1 and DateTimePicker1 directly. Progress updates
         ' still go through Invoke.
         System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
@@ -279,19 +279,19 @@ Public Class Form1
         If (Form1.startTime.CompareTo(Form1.endTime) < 0) Then
             Me.updateProgress("Creating Count Intervals", 1)
             ' Intervals must exist before files are read and vehicles assigned to them.
-            Me.createIntervals(int, Form1.endTime, Form1.startTime)
+            Me.createIntervals(interval, Form1.endTime, Form1.startTime)
             Me.updateProgress("Processing TDL Files", 5)
             Me.readFiles()
             Me.updateProgress("Assigning Vehicles to Intervals", 10)
             Helper_TMC.assignVehTointervals()
 
             Me.updateProgress("Preparing Excel File", 45)
-            Helper_TMC.getExcelFileReady(int)
+            Helper_TMC.getExcelFileReady(interval)
             Me.updateProgress("Assigning Vehicles to Corresponding Banks", 50)
             Helper_TMC.populateBanks()
-            Helper_TMC.findPeakHour(int)
+            Helper_TMC.findPeakHour(interval)
             Me.updateProgress("Doing Some Final Cleanup", 95)
-            Helper_TMC.setApproachNames(int)
+            Helper_TMC.setApproachNames(interval)
             Dim ss As Date = Me.DateTimePicker1.Value
             Helper_TMC.dateValue = ss.ToLongDateString()
             Helper_TMC.setStudyInfo()

@@ -53,7 +53,7 @@ Module Helper_TMC
     ''' approaches start at B, H, N and T. The banks use four columns each, starting at B, F, J and
     ''' N. The order is EB, WB, NB, SB, unlike the file header order.
     ''' </summary>
-    Public Sub setApproachNames(ByVal int As Integer)
+    Public Sub setApproachNames(ByVal interval As Integer)
         establishSheetObjects("Combined")
         InsertText(wsp, approachName_EB, "B", 2)
         InsertText(wsp, approachName_WB, "H", 2)
@@ -132,7 +132,7 @@ Module Helper_TMC
 
     End Sub
 
-    Public Sub findPeakHour(ByVal int As Integer)
+    Public Sub findPeakHour(ByVal interval As Integer)
 
         ' At least one hour must lie between start and end. Otherwise the Summary sheet is left
         ' untouched and only a message is shown.
@@ -146,16 +146,16 @@ Module Helper_TMC
             Next
             ' Intervals per hour: 60 / 15 gives 4 and 60 / 5 gives 12. Each moving total and the
             ' peak window span this many intervals.
-            Dim ints As Integer = CInt(60 / int)
+            Dim intervalsPerHour As Integer = CInt(60 / interval)
 
 
-            ' Window starts run from 0 to Count - ints. With 12 fifteen-minute intervals that
-            ' is starts 0 to 8, each summing four consecutive totals. For example, start 2 sums
+            ' Window starts run from 0 to Count - intervalsPerHour. With 12 fifteen-minute intervals
+            ' that is starts 0 to 8, each summing four consecutive totals. For example, start 2 sums
             ' intervals 2, 3, 4 and 5.
-            For K1 As Integer = 0 To Form1.intervals.Count - ints
+            For K1 As Integer = 0 To Form1.intervals.Count - intervalsPerHour
 
                 Dim sum As Integer = 0
-                For K2 As Integer = K1 To K1 + ints - 1
+                For K2 As Integer = K1 To K1 + intervalsPerHour - 1
                     sum = sum + Form1.intervals(K2).total
                 Next
                 Form1.intervals(K1).movingTotal = sum
@@ -184,9 +184,9 @@ Module Helper_TMC
             Dim m As Integer = 0
             Dim b1 As Integer = 0
 
-            ' This sums over the same ints intervals that produced max, starting at the winning
+            ' This sums over the same hour of intervals that produced max, starting at the winning
             ' kstar.
-            For K As Integer = kstar To kstar - 1 + ints
+            For K As Integer = kstar To kstar - 1 + intervalsPerHour
                 tp = tp + Form1.intervals(K).getTotalPedestrians
                 c = c + Form1.intervals(K).getTotal_C
                 t = t + Form1.intervals(K).getTotal_T
@@ -196,9 +196,9 @@ Module Helper_TMC
             Next
             'Summary sheet needs to be built here. After that, no one should be writing to the summary sheets again.
             establishSheetObjects("Summary")
-            For K1 As Integer = kstar To kstar - 1 + ints
-                ' Peak intervals go to Summary rows starting at 15. With ints = 4 they fill rows
-                ' 15 to 18, whatever kstar is.
+            For K1 As Integer = kstar To kstar - 1 + intervalsPerHour
+                ' Peak intervals go to Summary rows starting at 15. With intervalsPerHour = 4 they
+                ' fill rows 15 to 18, whatever kstar is.
                 insertIntoSummaryPeakHour(K1, K1 + 15 - kstar)
             Next
             'This code puts in the totals for the peak hour.
@@ -212,7 +212,7 @@ Module Helper_TMC
             InsertNumber(wsp, CStr(m / max), "AE", 9)
             InsertNumber(wsp, CStr(b1 / max), "AF", 9)
 
-            insertPeakHourFormulas(kstar, int, ints)
+            insertPeakHourFormulas(kstar, interval, intervalsPerHour)
 
             ' This save writes the Summary sheet once all peak-hour cells and formulas are in
             ' place.
@@ -337,14 +337,14 @@ Module Helper_TMC
     End Sub
 
     ''' <summary>
-    ''' The row under the peak rows 15 to 14 + ints gets the peak hour's period in column A and the
-    ''' sum of each count column B to Y over those rows.
+    ''' The row under the peak rows 15 to 14 + intervalsPerHour gets the peak hour's period in
+    ''' column A and the sum of each count column B to Y over those rows.
     ''' </summary>
-    Public Sub insertPeakHourFormulas(ByVal kstar As Integer, ByVal int As Integer, ByVal ints As Integer)
-        Dim row As Integer = 15 + ints
+    Public Sub insertPeakHourFormulas(ByVal kstar As Integer, ByVal interval As Integer, ByVal intervalsPerHour As Integer)
+        Dim row As Integer = 15 + intervalsPerHour
         Dim peak As New SimpleRow
         peak.startAtDate = Form1.intervals(kstar).startAtDate
-        peak.endAtDate = Form1.intervals(kstar + ints - 1).endAtDate
+        peak.endAtDate = Form1.intervals(kstar + intervalsPerHour - 1).endAtDate
         InsertText(wsp, peak.getTimePeriod, "A", row)
         For col As Integer = Asc("B") To Asc("Y")
             InsertFormula(wsp, "SUM(" & Chr(col) & "15:" & Chr(col) & (row - 1) & ")", Chr(col), row)
@@ -455,7 +455,7 @@ Module Helper_TMC
 
     End Sub
 
-    Public Sub getExcelFileReady(ByVal int As Integer)
+    Public Sub getExcelFileReady(ByVal interval As Integer)
         Dim fio As New FileInfo(System.Windows.Forms.Application.ExecutablePath)
 
         Dim dir As String = fio.DirectoryName
@@ -463,11 +463,11 @@ Module Helper_TMC
 
         ' Only 5 and 15 select a template. Any other interval length leaves wbname as Nothing, and
         ' File.Copy then throws.
-        If int = 5 Then
+        If interval = 5 Then
             wbname = dir + "\ReportTemplate05.dll"
         End If
 
-        If int = 15 Then
+        If interval = 15 Then
             wbname = dir + "\ReportTemplate15.dll"
         End If
 
