@@ -373,7 +373,7 @@ Public Class Form1
         Next
     End Sub
 
-    Private Sub Form1_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListBox_Files.DragEnter
+    Private Sub ListBox_Files_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListBox_Files.DragEnter
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
             e.Effect = DragDropEffects.All
             Me.ListBox_Files.BackColor = Color.LightSalmon
@@ -423,7 +423,7 @@ Public Class Form1
         Me.openFiles()
     End Sub
 
-    Private Sub GenerateReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Menu_GenerateReport.Click
+    Private Sub Menu_GenerateReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Menu_GenerateReport.Click
         Me.startReport()
     End Sub
 
