@@ -73,11 +73,10 @@ Public Class Form1
         Dim startTime As DateTime = Me.DateTimePicker1.Value
         Dim endTime As Date = Me.DateTimePicker2.Value
         Dim sr As New IO.StreamReader(fname)
-        Dim s1 As String = sr.ReadLine()
-        Dim td As DateTime, str1 As String, i As Integer, end_hour As Integer
+        sr.ReadLine() ' The header line.
+        Dim td As DateTime, start_hour As Integer, end_hour As Integer
         Dim end_date As DateTime
-        Dim end_str As String, index As Integer, str2 As String, sum As System.Array, endTime_Array As System.Array
-        Dim span As TimeSpan
+        Dim startFields As String(), endFields As String()
         Dim minuteOfStart As Integer, minuteOfEnd As Integer
 
         Do While sr.EndOfStream = False
@@ -86,17 +85,12 @@ Public Class Form1
                     ' Only the first row after the marker sets the start, even if a later row is
                     ' earlier.
                     If (counter = 1) Then
-                        str2 = sr.ReadLine()
-                        endTime_Array = str2.Split(CType(",", String))
-                        index = 0
-                        str1 = endTime_Array(index)
-                        If Not Date.TryParse(str1, startTime) Then Continue Do
+                        startFields = sr.ReadLine().Split(",")
+                        If Not Date.TryParse(startFields(0), startTime) Then Continue Do
                         endTime = startTime
                     Else
-                        sum = (sr.ReadLine()).Split(CType(",", String))
-                        index = 0
-                        end_str = sum(index)
-                        If Not Date.TryParse(end_str, end_date) Then Continue Do
+                        endFields = sr.ReadLine().Split(",")
+                        If Not Date.TryParse(endFields(0), end_date) Then Continue Do
                         If end_date.CompareTo(endTime) > 0 Then
                             endTime = end_date
                         End If
@@ -111,18 +105,18 @@ Public Class Form1
         Me.DateTimePicker1.Value = td
         ' Converts the 24-hour clock to the 12-hour list "01".."12": hour 0 is 12 AM, 1-11 map to
         ' index hour-1, 12 is 12 PM, and 13-23 map to index hour-13.
-        i = td.Hour
-        If i = 0 Then
+        start_hour = td.Hour
+        If start_hour = 0 Then
             Me.cmbHour1.SelectedIndex = 11
             Me.cmbPeriod1.SelectedIndex = 0
-        ElseIf i < 12 Then
-            Me.cmbHour1.SelectedIndex = i - 1
+        ElseIf start_hour < 12 Then
+            Me.cmbHour1.SelectedIndex = start_hour - 1
             Me.cmbPeriod1.SelectedIndex = 0
-        ElseIf i = 12 Then
+        ElseIf start_hour = 12 Then
             Me.cmbHour1.SelectedIndex = 11
             Me.cmbPeriod1.SelectedIndex = 1
         Else
-            Me.cmbHour1.SelectedIndex = i - 13
+            Me.cmbHour1.SelectedIndex = start_hour - 13
             Me.cmbPeriod1.SelectedIndex = 1
         End If
         minuteOfStart = td.Minute
@@ -154,8 +148,7 @@ Public Class Form1
         ' Only minutes 55-59 reach 60 here. These roll into the next hour at minute 00, and the
         ' date moves too, e.g. 11:57 PM becomes 12:00 AM the next day.
         If minuteOfEnd > 55 Then
-            span = New TimeSpan(1, 0, 0)
-            td = td.Add(span)
+            td = td.AddHours(1)
             end_hour = td.Hour
             If end_hour = 0 Then
                 Me.cmbHour2.SelectedIndex = 11
@@ -292,15 +285,12 @@ Public Class Form1
             Helper_TMC.findPeakHour(interval)
             Me.updateProgress("Doing Some Final Cleanup", 95)
             Helper_TMC.setApproachNames(interval)
-            Dim ss As Date = Me.DateTimePicker1.Value
-            Helper_TMC.dateValue = ss.ToLongDateString()
+            Helper_TMC.dateValue = Me.DateTimePicker1.Value.ToLongDateString()
             Helper_TMC.setStudyInfo()
             ' The Open XML SDK does not compute formulas, so Excel is told to recalculate the
             ' whole workbook when it opens the file.
             Report_Generator.ExcelStuff.ssd.WorkbookPart.Workbook.CalculationProperties.FullCalculationOnLoad = True
             Report_Generator.ExcelStuff.Spreadsheet_Close()
-            Dim f As New IO.FileInfo(System.Windows.Forms.Application.ExecutablePath)
-            Dim appDir As String = f.DirectoryName
             Dim templatePath As String = System.Windows.Forms.Application.UserAppDataPath & "\Template.dll"
             ' Runs after Spreadsheet_Close. Any existing file at outputPath is overwritten.
             IO.File.Copy(templatePath, outputPath, True)
