@@ -106,17 +106,13 @@ Module Helper_TMC
 
         ' A line whose first field is not a date, such as a blank line, is skipped. Any other line
         ' with fewer than four comma-separated fields throws when indexing split.
-        Dim split As Array = linestr.Split(",")
-        Dim c1 As Integer = 0
-        Dim c2 As Integer = 1
-        Dim c3 As Integer = 2
-        Dim c4 As Integer = 3
+        Dim split As String() = linestr.Split(",")
 
-        Dim dstring As String = split(c1)
+        Dim dstring As String = split(0)
         If Not DateTime.TryParse(dstring, Nothing) Then Exit Sub
         ' Fields 2 to 4 are joined without a separator. For example, "N", "T", "1" becomes "NT1".
         ' This must match the literals in assignToRow exactly, case included.
-        Dim dccstring As String = split(c2) & split(c3) & split(c4)
+        Dim dccstring As String = split(1) & split(2) & split(3)
         ' DateTime.Parse uses the current culture, so the timestamp format in the file must suit
         ' the machine's settings.
         Dim d As DateTime = DateTime.Parse(dstring)
@@ -136,9 +132,7 @@ Module Helper_TMC
 
         ' At least one hour must lie between start and end. Otherwise the Summary sheet is left
         ' untouched and only a message is shown.
-        Dim b As Boolean = (Form1.endTime - Form1.startTime).TotalHours >= 1
-
-        If b Then
+        If (Form1.endTime - Form1.startTime).TotalHours >= 1 Then
             For K As Integer = 0 To Form1.intervals.Count() - 1
                 ' Each interval's total is cached before the moving sums read it.
                 Form1.intervals(K).total = Form1.intervals(K).getTotalVehicles
@@ -182,7 +176,7 @@ Module Helper_TMC
             Dim c As Integer = 0
             Dim t As Integer = 0
             Dim m As Integer = 0
-            Dim b1 As Integer = 0
+            Dim b As Integer = 0
 
             ' This sums over the same hour of intervals that produced max, starting at the winning
             ' kstar.
@@ -191,7 +185,7 @@ Module Helper_TMC
                 c = c + Form1.intervals(K).getTotal_C
                 t = t + Form1.intervals(K).getTotal_T
                 m = m + Form1.intervals(K).getTotal_M
-                b1 = b1 + Form1.intervals(K).getTotal_B
+                b = b + Form1.intervals(K).getTotal_B
 
             Next
             'Summary sheet needs to be built here. After that, no one should be writing to the summary sheets again.
@@ -210,7 +204,7 @@ Module Helper_TMC
             InsertNumber(wsp, CStr(c / max), "AE", 7)
             InsertNumber(wsp, CStr(t / max), "AF", 7)
             InsertNumber(wsp, CStr(m / max), "AE", 9)
-            InsertNumber(wsp, CStr(b1 / max), "AF", 9)
+            InsertNumber(wsp, CStr(b / max), "AF", 9)
 
             insertPeakHourFormulas(kstar, interval, intervalsPerHour)
 
@@ -225,10 +219,7 @@ Module Helper_TMC
 
     Public Sub assignVehTointervals()
 
-        Dim sr As New SimpleRow
-        Dim counter As Integer = 0
-        Dim total As Integer = Form1.log.Count - 1
-
+        Dim sr As SimpleRow
 
         For k1 As Integer = 0 To Form1.log.Count - 1
             Dim cv As Vehicle = Form1.log(k1)
@@ -237,15 +228,10 @@ Module Helper_TMC
                 sr = Form1.intervals(K2)
                 ' Intervals are half-open, from startAtDate inclusive to endAtDate exclusive. A
                 ' vehicle stamped exactly on a boundary counts in the later interval.
-                Dim b2 As Boolean = cv.dval.CompareTo(sr.startAtDate) >= 0
-                Dim b3 As Boolean = cv.dval.CompareTo(sr.endAtDate) < 0
+                Dim notBeforeStart As Boolean = cv.dval.CompareTo(sr.startAtDate) >= 0
+                Dim beforeEnd As Boolean = cv.dval.CompareTo(sr.endAtDate) < 0
 
-                Dim b4 As Boolean = b2 And b3
-
-                If b4 Then
-                    counter = counter + 1
-                    Dim frac As Double = (counter * 1.0 / total)
-
+                If notBeforeStart And beforeEnd Then
                     assignToRow(cv, sr)
                     ' Only the first matching interval receives the vehicle. A vehicle outside
                     ' every interval is counted nowhere.
