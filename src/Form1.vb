@@ -4,9 +4,9 @@ Public Class Form1
     Public Shared endTime As Date
     Public Shared log As List(Of Vehicle)
     Public Shared fname As String
-    Public Shared ft As String
+    Public Shared fileType As String
     Public Shared sr As IO.StreamReader
-    Public Shared cs As String
+    Public Shared selectedFile As String
     Public _worker As System.Threading.Thread
     Private CommandLineArguments() As String 'Contains Command Line Arguments
     Private scode As String
@@ -54,10 +54,10 @@ Public Class Form1
         End While
         dateList.Add(endTime)
         For i As Integer = 1 To dateList.Count - 1
-            Dim interval1 As New SimpleRow
-            interval1.startAtDate = dateList.Item(i - 1)
-            interval1.endAtDate = dateList.Item(i)
-            intervals.Add(interval1)
+            Dim row As New SimpleRow
+            row.startAtDate = dateList.Item(i - 1)
+            row.endAtDate = dateList.Item(i)
+            intervals.Add(row)
         Next
     End Sub
 
@@ -215,30 +215,30 @@ Public Class Form1
             sr = New IO.StreamReader(fname)
             ' The header line is read here, so the helper gets the reader positioned at the second
             ' line.
-            ft = sr.ReadLine()
+            fileType = sr.ReadLine()
             'Select the appropriate handler
-            If ft.Contains(FIELDTMC1) Then 'Version 1 of our Almighty Travel Demand File Format
+            If fileType.Contains(FIELDTMC1) Then 'Version 1 of our Almighty Travel Demand File Format
                 Report_Generator.Helper_TMC.readFiles_TMC(sr) 'Call the helper sub for this version.
             End If
         Next 'Start reading the next file
     End Sub
     Public Sub openFiles()
         If (Me.OpenFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK) Then
-            For tbyIndex As Integer = 0 To OpenFileDialog1.FileNames.Count - 1
-                cs = OpenFileDialog1.FileNames.ElementAt(tbyIndex)
-                Dim f As New IO.FileInfo(cs)
-                If (Me.looksLegit(cs) And f.Extension.Equals(".tdl")) Then
+            For i As Integer = 0 To OpenFileDialog1.FileNames.Count - 1
+                selectedFile = OpenFileDialog1.FileNames.ElementAt(i)
+                Dim f As New IO.FileInfo(selectedFile)
+                If (Me.looksLegit(selectedFile) And f.Extension.Equals(".tdl")) Then
                     If Me.ListBox_Files.Items.Count = 0 Then
                         Me.enablePanels()
                     End If
                     ' The times must be read before Add, because the check relies on the list
                     ' still being empty.
                     If (Me.ListBox_Files.Items.Count = 0) Then 'This is the first file being added so read the time off from here.
-                        getTimesFromFile(cs) 'Read the start and end times in the TDL file.
+                        getTimesFromFile(selectedFile) 'Read the start and end times in the TDL file.
                     End If
-                    Me.ListBox_Files.Items.Add(cs)
+                    Me.ListBox_Files.Items.Add(selectedFile)
                 Else
-                    MsgBox("'" & cs & "'  does not appear to be a valid TDL file. It will not be added to the file list.", MsgBoxStyle.Information, "Problem Detected")
+                    MsgBox("'" & selectedFile & "'  does not appear to be a valid TDL file. It will not be added to the file list.", MsgBoxStyle.Information, "Problem Detected")
                 End If
             Next
         End If
@@ -375,13 +375,13 @@ Public Class Form1
     ''' Only the first line is checked, and it only needs to contain FIELDTMC1.
     ''' </summary>
     Private Function looksLegit(ByVal f As String) As Boolean
-        Dim ft As IO.StreamReader = New IO.StreamReader(f)
+        Dim reader As IO.StreamReader = New IO.StreamReader(f)
         Dim isLegit As Boolean
         isLegit = False
-        If ft.ReadLine()?.Contains(FIELDTMC1) Then
+        If reader.ReadLine()?.Contains(FIELDTMC1) Then
             isLegit = True
         End If
-        ft.Close() 'Close this file opened to check for the header
+        reader.Close() 'Close this file opened to check for the header
         Return isLegit
     End Function
 
